@@ -97,7 +97,7 @@ Public Class DischargeListTests
             Dim send = Function(sBody As String) client.PostAsync(PageSession.PageUrl & "/SendSMSDisBillReady",
                 New StringContent(sBody, Text.Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result
             Assert.Equal("{""d"":""T""}", send("{""paramData"":{""dmcslno"":""" & iSent & """}}"))
-            Assert.Equal(1, CInt(PageSession.Scalar("SELECT smscount FROM discharge_bill WHERE dmc_slno = " & iSent)))
+            Assert.Equal(1, PageSession.SmsCount(iSent))
             Assert.Contains("mobile=9000000041 message=Dear%20Sam%20Sender,%20the%20discharge%20bill%20for%20IP%20No%20IPSMS1%20is%20ready.", IO.File.ReadAllText(sLog))
             Assert.Equal("{""d"":""F""}", send("{""paramData"":{""dmcslno"":""" & iNoMobile & """}}"))
             Assert.Equal("{""d"":""E""}", send("{""paramData"":{}}"))

@@ -67,11 +67,12 @@ Public Class PageSession
         End Using
     End Function
 
-    Public Shared Function Scalar(ByVal sSql As String) As Object
+    Public Shared Function SmsCount(ByVal iDmcSlno As Integer) As Integer
         Using con As New NpgsqlConnection(ConnectionString)
             con.Open()
-            Using cmd As New NpgsqlCommand(sSql, con)
-                Return cmd.ExecuteScalar()
+            Using cmd As New NpgsqlCommand("SELECT smscount FROM discharge_bill WHERE dmc_slno = @DmcSlno", con)
+                cmd.Parameters.AddWithValue("DmcSlno", iDmcSlno)
+                Return CInt(cmd.ExecuteScalar())
             End Using
         End Using
     End Function
