@@ -14,9 +14,10 @@ stop() {
 }
 
 setup() {
-    if [ -n "$CI" ] || ! command -v fastcgi-mono-server4 nginx llvm-rc psql >/dev/null || ! command -v mono >/dev/null; then
+    PACKAGES="mono-complete mono-fastcgi-server4 nginx-light llvm postgresql"
+    if [ -n "$CI" ] || ! dpkg -s $PACKAGES >/dev/null 2>&1; then
         apt-get update
-        DEBIAN_FRONTEND=noninteractive apt-get install -y --no-upgrade mono-complete mono-fastcgi-server4 nginx-light llvm postgresql
+        DEBIAN_FRONTEND=noninteractive apt-get install -y --no-upgrade $PACKAGES
     fi
     (cd src && npm ci --no-audit --no-fund)
     dotnet build src/App.vbproj

@@ -8,14 +8,12 @@ Public Class PageSession
     Public Const PageUrl As String = "http://127.0.0.1:8080/IP/IPDischargeList.aspx"
     Public Const ConnectionString As String = "Host=127.0.0.1;Port=5432;Database=hospital;Username=hospital;Password=hospital"
     Private ReadOnly _client As New HttpClient()
-    Private ReadOnly _hidden As New Dictionary(Of String, String)
     Public ReadOnly Fields As New Dictionary(Of String, String)
 
     Public Function Open(Optional ByVal sQuery As String = "?Module=IP") As String
         Dim sHtml As String = _client.GetStringAsync(PageUrl & sQuery).Result
         For Each m As Match In Regex.Matches(sHtml, "<input (?![^>]*type=""button"")[^>]*?name=""([^""]+)""[^>]*?value=""([^""]*)""")
-            Dim sName As String = m.Groups(1).Value
-            If sName.StartsWith("__") Then _hidden(sName) = m.Groups(2).Value Else Fields(sName) = Net.WebUtility.HtmlDecode(m.Groups(2).Value)
+            Fields(m.Groups(1).Value) = Net.WebUtility.HtmlDecode(m.Groups(2).Value)
         Next
         Return sHtml
     End Function
@@ -23,9 +21,6 @@ Public Class PageSession
     ''' <summary>Posts back as the control sTarget and returns the response's panels and scripts.</summary>
     Public Function PostBack(ByVal sTarget As String, Optional ByVal sArgument As String = "") As String
         Dim form As New Dictionary(Of String, String)(Fields)
-        For Each kv In _hidden
-            form(kv.Key) = kv.Value
-        Next
         form("ScriptManger1") = "UpdatePanel1|" & sTarget
         form("__EVENTTARGET") = sTarget
         form("__EVENTARGUMENT") = sArgument
@@ -38,7 +33,7 @@ Public Class PageSession
         While i < sDelta.Length
             Dim parts() As String = sDelta.Substring(i).Split(New Char() {"|"c}, 4)
             Dim sContent As String = parts(3).Substring(0, CInt(parts(0)))
-            If parts(1) = "hiddenField" Then _hidden(parts(2)) = sContent
+            If parts(1) = "hiddenField" Then Fields(parts(2)) = sContent
             i += parts(0).Length + parts(1).Length + parts(2).Length + 3 + sContent.Length + 1
         End While
         Return sDelta

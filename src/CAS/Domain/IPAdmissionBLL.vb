@@ -38,10 +38,11 @@ Public Class IPAdmissionBLL
     Public Function SendSMSWhenDisBillReady(ByVal sDmcSlno As String) As Boolean
         Using con As New NpgsqlConnection(ConfigurationManager.ConnectionStrings("Hospital").ConnectionString)
             con.Open()
+            Dim iDmcSlno As Integer = CInt(sDmcSlno)
             Dim sMobile As String = "", sMessage As String = ""
             Using cmd As New NpgsqlCommand("SELECT p.pat_name, a.ip_no, p.ptc_mobile FROM discharge_bill b JOIN ip_admission a ON a.ip_no = b.ip_no " &
                     "JOIN patient p ON p.pt_no = a.pt_no WHERE b.dmc_slno = @DmcSlno", con)
-                cmd.Parameters.AddWithValue("DmcSlno", CInt(sDmcSlno))
+                cmd.Parameters.AddWithValue("DmcSlno", iDmcSlno)
                 Using dr = cmd.ExecuteReader()
                     If dr.Read() AndAlso Not dr.IsDBNull(2) Then
                         sMobile = dr.GetString(2).Trim()
@@ -62,7 +63,7 @@ Public Class IPAdmissionBLL
             End Using
 
             Using cmd As New NpgsqlCommand("UPDATE discharge_bill SET smscount = smscount + 1 WHERE dmc_slno = @DmcSlno", con)
-                cmd.Parameters.AddWithValue("DmcSlno", CInt(sDmcSlno))
+                cmd.Parameters.AddWithValue("DmcSlno", iDmcSlno)
                 cmd.ExecuteNonQuery()
             End Using
         End Using
