@@ -160,8 +160,9 @@ Partial Class IP_IPDischargeList
     End Sub
 
     Protected Sub grdPatients_RowDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewRowEventArgs) Handles grdPatients.RowDataBound
-        ' This runs for every bound row; it places the header and top pager in thead and the
-        ' bottom pager in tfoot.
+        ' This runs for every bound row, the pager rows included; it places the header and top pager
+        ' in thead and the bottom pager in tfoot. The bottom pager is bound before the grid holds it
+        ' as BottomPagerRow, so it is reached through e.Row.
         grdPatients.UseAccessibleHeader = True
         If Not IsNothing(grdPatients.HeaderRow) Then
             grdPatients.HeaderRow.TableSection = TableRowSection.TableHeader
@@ -169,8 +170,8 @@ Partial Class IP_IPDischargeList
         If Not IsNothing(grdPatients.TopPagerRow) Then
             grdPatients.TopPagerRow.TableSection = TableRowSection.TableHeader
         End If
-        If Not IsNothing(grdPatients.BottomPagerRow) Then
-            grdPatients.BottomPagerRow.TableSection = TableRowSection.TableFooter
+        If e.Row.RowType = DataControlRowType.Pager AndAlso e.Row IsNot grdPatients.TopPagerRow Then
+            e.Row.TableSection = TableRowSection.TableFooter
         End If
     End Sub
 End Class
