@@ -8,7 +8,7 @@ Imports Cylaza.Mediware.CAS
 
 Partial Class IP_IPDischargeList
     Inherits System.Web.UI.Page
-    Dim _grenscript As New GenFunction
+    Dim _GenFun As New GenFunction
 
 
     Private Sub ShowMessage(ByVal sMessage As String, Optional ByVal bAutoHide As Boolean = True)
@@ -40,7 +40,7 @@ Partial Class IP_IPDischargeList
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me._grenscript.CheckSession()
+            Me._GenFun.CheckSession()
             If Not IsPostBack Then
                 ' The default is today in the same dd/MM/yyyy pattern that LoadPatients parses;
                 ' InvariantCulture keeps "/" as the separator whatever the server culture.
@@ -49,7 +49,7 @@ Partial Class IP_IPDischargeList
                 LoadPatients()
             End If
         Catch ex As Exception
-            Me._grenscript.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex)
+            Me._GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex)
         End Try
     End Sub
 
@@ -66,7 +66,7 @@ Partial Class IP_IPDischargeList
         Dim dtDischargePatients As New DataTable
         Dim dtBillDate As DateTime
         Dim sPatientNo As String = ""
-        Dim _grenscript As New GenFunction()
+        Dim _GenFun As New GenFunction()
         Dim _objPatientBLL = New Cylaza.Mediware.CAS.Domain.PatientBLL()
 
         Try
@@ -85,7 +85,7 @@ Partial Class IP_IPDischargeList
             End If
 
             If txtBillDate.Value <> "" Then
-                _grenscript.ConvertToDate(txtBillDate.Value, dtBillDate, "dd/MM/yyyy")
+                _GenFun.ConvertToDate(txtBillDate.Value, dtBillDate, "dd/MM/yyyy")
             Else
                 ' The search still runs after this warning, with dtBillDate left at
                 ' DateTime.MinValue.
@@ -97,7 +97,7 @@ Partial Class IP_IPDischargeList
             grdPatients.DataSource = dtDischargePatients
             grdPatients.DataBind()
         Catch ex As Exception
-            _grenscript.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex)
+            _GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex)
         End Try
     End Sub
 
@@ -121,15 +121,14 @@ Partial Class IP_IPDischargeList
         Dim output As New System.Text.StringBuilder
         Dim dtDischargePatientInfo As New DataTable
         Dim _Status As String = ""
-        Dim _grenscript As New GenFunction
+        Dim _GenFun As New GenFunction
         Dim _resStatus As Object
         Dim _IPAdmissionBLL As New Cylaza.Mediware.CAS.Domain.IPAdmissionBLL
 
-        Dim _GenFun As New GenFunction()
         output.Append("")
         Try
             ' Checking the Validation for Call Session...
-            _grenscript.CheckSession()
+            _GenFun.CheckSession()
             _resStatus = _IPAdmissionBLL.SendSMSWhenDisBillReady(paramData("dmcslno"))
             If IsNothing(_resStatus) Then
                 _Status = CStr("E")
@@ -141,7 +140,7 @@ Partial Class IP_IPDischargeList
                 End If
             End If
         Catch ex As Exception
-            _grenscript.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex)
+            _GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex)
             _Status = CStr("E")
         End Try
 
