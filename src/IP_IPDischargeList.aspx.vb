@@ -118,30 +118,27 @@ Partial Class IP_IPDischargeList
     ''' </summary>
     <WebMethod()> _
     Public Shared Function SendSMSDisBillReady(ByVal paramData As Dictionary(Of String, String)) As String
-        Dim output As New System.Text.StringBuilder
-        Dim dtDischargePatientInfo As New DataTable
         Dim _Status As String = ""
         Dim _GenFun As New GenFunction
         Dim _resStatus As Object
         Dim _IPAdmissionBLL As New Cylaza.Mediware.CAS.Domain.IPAdmissionBLL
 
-        output.Append("")
         Try
             ' Checking the Validation for Call Session...
             _GenFun.CheckSession()
             _resStatus = _IPAdmissionBLL.SendSMSWhenDisBillReady(paramData("dmcslno"))
             If IsNothing(_resStatus) Then
-                _Status = CStr("E")
+                _Status = "E"
             Else
                 If _resStatus = True Then
-                    _Status = CStr("T")
+                    _Status = "T"
                 Else
-                    _Status = CStr("F")
+                    _Status = "F"
                 End If
             End If
         Catch ex As Exception
             _GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex)
-            _Status = CStr("E")
+            _Status = "E"
         End Try
 
         Return _Status
